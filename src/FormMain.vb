@@ -17,6 +17,12 @@ Public Class FormMain
         Me.Top = My.Settings.Top
     End Sub
 
+    'フォームの表示位置を記録する
+    Private Sub FormMain_FormClosing(sender As Object, e As FormClosingEventArgs) Handles Me.FormClosing
+        My.Settings.Left = Me.Left
+        My.Settings.Top = Me.Top
+    End Sub
+
 
     Private Sub FormMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Me.Text = "小６分数、小数、整数のまじったかけ算とわり算"
@@ -66,7 +72,7 @@ Public Class FormMain
         End With
         ' This runs after the labels are built, so label 1 keeps the spaced title. Only
         ' StageTitle(1) gets the full word.
-        StageTitle(1) = "２．小数を分数になおし、それを規約分数にする"
+        StageTitle(1) = "２．小数を分数になおし、それを既約分数にする"
 
         For i = 0 To StageCount - 1
             LblChallengeCount(i) = New Label

@@ -821,7 +821,7 @@ Public Class FormStage
                     ' Blocks the UI thread for 800 ms before the circle and its sound appear.
                     Threading.Thread.Sleep(800)
                     PicQuestionArea.SizeMode = PictureBoxSizeMode.Zoom '　大きさを「PictureBoxの大きさに収める」　要素のAuto Sizeを止めないと、PictureBoxに収まらない。
-                    PicQuestionArea.Image = Image.FromFile(Application.StartupPath & "\Parts\maru.jpg")
+                    PicQuestionArea.Image = Image.FromFile(IO.Path.Combine(Application.StartupPath, "Parts", "maru.jpg"))
                     Maru.Play() '音声
                     Maru.Dispose()
                 End If
@@ -866,12 +866,15 @@ Public Class FormStage
                         Fs.Close()
 
                         ' Yes closes this form and shows FormMain again. Any other result closes
-                        ' FormMain.
+                        ' this form, then FormMain, which ends the program. FormMain is closed
+                        ' only after this dialog's loop has ended and FormStage_Closed has shown
+                        ' it: closed from inside that loop, Mono keeps this dialog open.
                         If .DialogResult = DialogResult.Yes Then
                             Me.Close()
                             FormMain.Show()
                         Else
-                            FormMain.Close()
+                            Me.Close()
+                            FormMain.BeginInvoke(New MethodInvoker(AddressOf FormMain.Close))
                         End If
                     End With
                 End If
