@@ -17,8 +17,8 @@ Public Class FractionOnlyBuildPaintData
     Public Sub New(Advice As List(Of String))
         ' A fraction is [..]/[..], whose brackets may hold colour markers, or digits/digits.
         Dim Fraction As New System.Text.RegularExpressions.Regex("\[([^\]]*)\]/\[([^\]]*)\]|(\d+)/(\d+)")
-        Using Bmp As New Bitmap(1, 1)
-            G = Graphics.FromImage(Bmp)
+        Using Bmp As New Bitmap(1, 1), Measure As Graphics = Graphics.FromImage(Bmp)
+            G = Measure
             Dim LineHeight As Single = G.MeasureString("あ", Fnt).Height / Scale
             Dim Top As Single = 0
             For Each Entry As String In Advice
@@ -38,13 +38,13 @@ Public Class FractionOnlyBuildPaintData
                         Dim Deno = Pieces(If(M.Groups(2).Success, M.Groups(2).Value, M.Groups(4).Value))
                         Dim NumeWidth As Single = Nume.Sum(Function(P) WordWidth(P(0)))
                         Dim DenoWidth As Single = Deno.Sum(Function(P) WordWidth(P(0)))
-                        Dim Line1 As String = Bar
-                        While WordWidth(Line1) < Math.Max(NumeWidth, DenoWidth)
-                            Line1 &= Bar
+                        Dim BarWord As String = Bar
+                        While WordWidth(BarWord) < Math.Max(NumeWidth, DenoWidth)
+                            BarWord &= Bar
                         End While
-                        Dim BarWidth As Single = WordWidth(Line1)
+                        Dim BarWidth As Single = WordWidth(BarWord)
                         Place(Nume, X + (BarWidth - NumeWidth) / 2, Top)
-                        Place(New List(Of String()) From {New String() {Line1, BarColour}}, X, TextTop)
+                        Place(New List(Of String()) From {New String() {BarWord, BarColour}}, X, TextTop)
                         Place(Deno, X + (BarWidth - DenoWidth) / 2, Top + LineHeight)
                         X += BarWidth
                         Start = M.Index + M.Length
@@ -56,7 +56,6 @@ Public Class FractionOnlyBuildPaintData
                     Top += If(Found.Count > 0, 2 * LineHeight, LineHeight)
                 Next
             Next
-            G.Dispose()
         End Using
     End Sub
 

@@ -31,14 +31,17 @@ Public Class StageTests
     ''' <summary>
     ''' Clicks stage title Index on FormMain, answers every question, then はい to もう一度.
     ''' </summary>
-    Private Sub RunFromTitle(Index As Integer, Steps As Func(Of String, IEnumerable(Of Integer())))
+    Private Sub RunFromTitle(Index As Integer, Title As String, Steps As Func(Of String, IEnumerable(Of Integer())))
         Dim Main = ShowMain()
         Main.Marutsuke = False
         Main.Sound = False
         Dim Stage = My.Forms.FormStage
         Dim TryOrNot = My.Forms.FormTryOrNot
         WhenShown(TryOrNot, Sub() TryOrNot.BtnYes.PerformClick())
-        WhenShown(Stage, Sub() AnswerEveryQuestion(Main, Stage, Steps))
+        WhenShown(Stage, Sub()
+                             Assert.Equal(Title, Stage.Text)
+                             AnswerEveryQuestion(Main, Stage, Steps)
+                         End Sub)
         Click(Field(Of Label())(Main, "Lbl")(Index))
 
         Assert.True(Stage.IsDisposed)
@@ -49,18 +52,19 @@ Public Class StageTests
 
     <Fact>
     Public Sub Stage1TurnsTenDecimalsIntoFractions()
-        RunFromTitle(0, Function(D) {AsFraction(D)})
+        RunFromTitle(0, "１．小数を分数になおす［10 問］", Function(D) {AsFraction(D)})
         Assert.Equal({"1,10,10"}, IO.File.ReadAllLines(ResultFile))
         Assert.Equal({"1,1", "2,0", "3,0"}, IO.File.ReadAllLines(TimesFile))
     End Sub
 
     <Fact>
     Public Sub Stage2ReducesEachFraction()
-        RunFromTitle(1, Function(D)
-                            Dim F = AsFraction(D)
-                            Dim G = GCD(F(0), F(1))
-                            Return {F, New Integer() {F(0) \ G, F(1) \ G}}
-                        End Function)
+        Dim Reduced = Function(D As String) As IEnumerable(Of Integer())
+                          Dim F = AsFraction(D)
+                          Dim G = GCD(F(0), F(1))
+                          Return {F, New Integer() {F(0) \ G, F(1) \ G}}
+                      End Function
+        RunFromTitle(1, "２．小数を分数になおし、それを既約分数にする［10 問］", Reduced)
         Assert.Equal({"2,20,20"}, IO.File.ReadAllLines(ResultFile))
     End Sub
 
