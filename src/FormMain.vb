@@ -160,7 +160,9 @@ Public Class FormMain
     Private Sub Label_MouseLeave(sender As Object, e As EventArgs)
         Dim Lbl As Label = DirectCast(sender, Label)
         Lbl.ForeColor = SystemColors.ControlText
-        Lbl.Font = New Font(Lbl.Font, FontStyle.Regular)
+        Dim BoldFont As Font = Lbl.Font
+        Lbl.ResetFont() 'GroupBox の普通の文字に戻す
+        BoldFont.Dispose()
     End Sub
 
     Private Sub StageClick(sender As Object, e As EventArgs)

@@ -89,8 +89,8 @@ Public Class FormStage
     End Sub
 
     Private Sub FormStage_Resize(sender As Object, e As EventArgs) Handles MyBase.Resize
-        ' This is the full screen height, not the working area.
-        Dim WorkingHeight As Integer = Screen.PrimaryScreen.Bounds.Height
+        ' The working area, so the bottom edge stays above the taskbar.
+        Dim WorkingHeight As Integer = Screen.PrimaryScreen.WorkingArea.Height
         Dim DblClkHeight As Integer = Me.Top + Me.Height
 
         ' Left always follows FormMain. Only when the bottom edge passes the screen is the form
@@ -111,6 +111,7 @@ Public Class FormStage
     Private Sub ResetControls()
         'まず「問題図」PictureBoxから出力された画像を取り除く
         If PicQuestionArea.Image IsNot Nothing Then
+            PicQuestionArea.Image.Dispose()
             PicQuestionArea.Image = Nothing
         End If
 
@@ -126,6 +127,7 @@ Public Class FormStage
 
         For Each ctrl As Label In DiscardLabelList
             PicQuestionArea.Controls.Remove(ctrl)
+            ctrl.Dispose()
         Next
 
         Advice = New List(Of String) 'アドバイスデータスッキリ
@@ -307,8 +309,9 @@ Public Class FormStage
         Timer.Stop()
 
         '変わる数値・文字・その他なしの簡単な問題（変わるのは答えの数値のみ）：ステージ1では、最初に説明文を置く
-        If NowStage = 1 Then
-            ' Added to the form, not to PicQuestionArea, so ResetControls does not remove it.
+        If NowStage = 1 AndAlso QNmbr = 1 Then
+            ' Added at the first question, to the form and not to PicQuestionArea, so ResetControls
+            ' does not remove it.
             Dim RLbl As New Label
             Me.Controls.Add(RLbl)
             With RLbl
@@ -973,6 +976,7 @@ Public Class FormStage
                 e.Graphics.DrawString(Word, Fc, Brush, BaseLeft, BaseTop)
             Next s2
         Next l
+        Fnt.Dispose()
     End Sub
 
     Private Function GetWorldHeight(Data As List(Of String)) As Single

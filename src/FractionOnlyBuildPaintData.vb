@@ -57,6 +57,7 @@ Public Class FractionOnlyBuildPaintData
                 Next
             Next
         End Using
+        Fnt.Dispose()
     End Sub
 
     Public Function Result() As List(Of String)

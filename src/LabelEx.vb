@@ -27,7 +27,9 @@ Public Class LabelEx
                 ' The default colour doubles as a marker: choosing 171,173,179 explicitly still
                 ' gives the visual-style border.
                 If Me._CustomBorderColor <> Color.FromArgb(171, 173, 179) Then
-                    g.DrawRectangle(New Pen(Me._CustomBorderColor), 0, 0, Me.Width - 1, Me.Height - 1)
+                    Using p As New Pen(Me._CustomBorderColor)
+                        g.DrawRectangle(p, 0, 0, Me.Width - 1, Me.Height - 1)
+                    End Using
                 Else
                     ControlPaint.DrawVisualStyleBorder(g, New Rectangle(0, 0, Me.Width - 1, Me.Height - 1))
                 End If

@@ -34,6 +34,20 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub StageTitleTurnsBoldUnderThePointerAndReleasesTheBoldFont()
+        Dim Main = ShowMain()
+        Dim Title = Field(Of Label())(Main, "Lbl")(0)
+        Dim Flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnMouseEnter", Flags).Invoke(Title, {EventArgs.Empty})
+        Dim Bold = Title.Font
+        Assert.True(Bold.Bold)
+        GetType(Control).GetMethod("OnMouseLeave", Flags).Invoke(Title, {EventArgs.Empty})
+        Assert.False(Title.Font.Bold)
+        ' A disposed font has no handle left to give.
+        Assert.ThrowsAny(Of Exception)(Sub() Bold.ToHfont())
+    End Sub
+
+    <Fact>
     Public Sub SettingsMenuFlipsSoundAndMarutsuke()
         Dim Main = ShowMain()
         Dim Sound = Main.Sound

@@ -18,7 +18,13 @@ Public Class StageTests
     Private Sub AnswerEveryQuestion(Main As FormMain, Stage As FormStage, Steps As Func(Of String, IEnumerable(Of Integer())))
         Assert.Equal(10, Main.Question.Count)
         For Each D In Main.Question
+            Dim Shown = Stage.PicQuestionArea.Controls.OfType(Of Label).Where(Function(L) L.Name <> "LblBlink").ToList()
+            Dim Circle = Stage.PicQuestionArea.Image
             Stage.BtnQuestion.PerformClick()
+            ' The last question's labels and circle are released, and stage 1's help is shown once.
+            Assert.All(Shown, Sub(L) Assert.True(L.IsDisposed))
+            If Circle IsNot Nothing Then Assert.ThrowsAny(Of Exception)(Function() Circle.Width)
+            Assert.InRange(Stage.Controls.OfType(Of Label).Count(Function(L) L.Text.StartsWith("小数を分数になおします。")), 0, 1)
             Assert.Equal(D, Stage.PicQuestionArea.Controls.OfType(Of Label).Single(Function(L) L.Name = "Decimals").Text)
             For Each S In Steps(D)
                 NextStep(Stage)
@@ -33,7 +39,7 @@ Public Class StageTests
     ''' </summary>
     Private Sub RunFromTitle(Index As Integer, Title As String, Steps As Func(Of String, IEnumerable(Of Integer())))
         Dim Main = ShowMain()
-        Main.Marutsuke = False
+        Main.Marutsuke = True
         Main.Sound = False
         Dim Stage = My.Forms.FormStage
         Dim TryOrNot = My.Forms.FormTryOrNot
