@@ -2,7 +2,7 @@ Public Class FormMain
     Const StageCount As Integer = 3
     Public NowStage As Integer
     Dim Lbl(3) As Label
-    Dim LblChallengeCount(2) As Label
+    Dim LblChallengeCount(StageCount - 1) As Label
     Dim GBox As GroupBox
     Public ChallengeTimes(StageCount - 1) As Integer
     Public Sound As Boolean = True
@@ -257,7 +257,7 @@ Public Class FormMain
     Private Sub 今までの成績RTSMI_Click(sender As Object, e As EventArgs) Handles 今までの成績RTSMI.Click
         With My.Forms.FormRecord
             .StartPosition = FormStartPosition.CenterScreen
-            .ShowDialog(CType(Me, IWin32Window))
+            .ShowDialog(Me)
             .Dispose()
         End With
     End Sub
@@ -265,7 +265,7 @@ Public Class FormMain
     Private Sub 成績のクリアCTSMI_Click(sender As Object, e As EventArgs) Handles 成績のクリアCTSMI.Click
         With My.Forms.FormConfirm
             .StartPosition = FormStartPosition.CenterParent
-            .ShowDialog(CType(Me, IWin32Window))
+            .ShowDialog(Me)
 
             'Yesが選択された時は成績を消去する
             If (.DialogResult = DialogResult.Yes) Then
@@ -279,8 +279,8 @@ Public Class FormMain
                     File.WriteLine((iStr + 1).ToString + "," + "0")
                 Next
                 File.Close()
-                ' Upper bound 2 gives three zeros, one per stage.
-                ChallengeTimes = New Integer(2) {}
+                ' One zero per stage.
+                ChallengeTimes = New Integer(StageCount - 1) {}
                 ChallengeTimesMark()
             End If
             .Dispose()
@@ -288,12 +288,12 @@ Public Class FormMain
     End Sub
 
     Private Sub 操作説明MTSMI_Click(sender As Object, e As EventArgs) Handles 操作説明MTSMI.Click
-        Dim p As System.Diagnostics.Process = System.Diagnostics.Process.Start(Application.StartupPath & "\Parts\操作説明書\index.html")
+        System.Diagnostics.Process.Start(Application.StartupPath & "\Parts\操作説明書\index.html")
     End Sub
 
     Private Sub バージョン情報ATSMI_Click(sender As Object, e As EventArgs) Handles バージョン情報ATSMI.Click
         With My.Forms.AboutBox1
-            .ShowDialog(CType(Me, IWin32Window))
+            .ShowDialog(Me)
             .Dispose()
         End With
     End Sub
