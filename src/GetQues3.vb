@@ -263,7 +263,6 @@ Public Class GetQues3
     ''' Two zeros divide by zero, and a product beyond Integer range throws OverflowException.
     ''' </summary>
     Public Function LCM(N1 As Integer, N2 As Integer) As Integer '最小公倍数
-        Dim Result = Math.Abs(N1 * N2 \ GCD(N1, N2))
-        Return Result
+        Return Math.Abs(N1 * N2 \ GCD(N1, N2))
     End Function
 End Class

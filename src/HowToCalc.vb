@@ -22,8 +22,7 @@ Public Class HowToCalc
     Sub New(Formula As String)
         ' Stage is read once here and Calc runs inside the constructor. One instance therefore
         ' holds the steps for one formula, at the stage that was current when it was created.
-        Dim fm As FormMain = FormMain
-        Stage = fm.NowStage
+        Stage = FormMain.NowStage
         Calc(Formula)
 
     End Sub
@@ -358,7 +357,7 @@ Public Class HowToCalc
                 RightAnswer.Add(Formula)
 
                 '分子、分母が割り切れるなら約分する
-                Dim flag As Boolean
+                Dim CanBeReduced As Boolean
                 ' Only cross pairs are checked, since each fraction is already reduced within
                 ' itself. These are the same six pairs GetReductionResultPattern tests, so it
                 ' never returns an empty list here.
@@ -368,33 +367,33 @@ Public Class HowToCalc
                    GCD(Numer2, Denomi3) <> 1 OrElse
                    GCD(Numer3, Denomi1) <> 1 OrElse
                    GCD(Numer3, Denomi2) <> 1 Then
-                    flag = True
+                    CanBeReduced = True
                 Else
-                    flag = False
+                    CanBeReduced = False
                 End If
 
-                If flag = True Then
+                If CanBeReduced = True Then
                     Advice.Add("分子、分母を約分します。" & vbCr &
                                 "[ó2ð×1×ò3ð]/[ò3ð×5×ó4ð]=[1×1×1]/[1×5×2]")
 
                     ' Every distinct result of cancelling in a different order is joined with "Or"
                     ' into a single answer entry, so any of those forms counts as correct.
-                    Dim l As List(Of String) = GetReductionResultPattern(Numer1, Numer2, Numer3, Denomi1, Denomi2, Denomi3)
+                    Dim Patterns As List(Of String) = GetReductionResultPattern(Numer1, Numer2, Numer3, Denomi1, Denomi2, Denomi3)
                     Formula = ""
-                    For Each elm As String In l
+                    For Each elm As String In Patterns
                         ' The entries are distinct, so only the first one has index 0 and starts
                         ' the string.
-                        If l.IndexOf(elm) = 0 Then
+                        If Patterns.IndexOf(elm) = 0 Then
                             Formula = elm
                         Else
-                            Formula = CStr(Formula) & "Or" & CStr(elm)
+                            Formula = Formula & "Or" & elm
                         End If
                     Next
 
                     RightAnswer.Add(Formula)
                     ' The first pattern's numbers replace Numer1 to Denomi3 for the final
                     ' multiplication.
-                    Formula = l(0)
+                    Formula = Patterns(0)
                     Formula = Formula.Replace("[", "")
                     Formula = Formula.Replace("]", "")
                     sStr = Formula.Split("/")
@@ -585,68 +584,65 @@ Public Class HowToCalc
         Dim msList As New List(Of String)
 
 
-        For Each msg As String In MakePloduct
+        For Each Ordering As String In MakePloduct
 
-            Dim x As Integer = NumeA
-            Dim y As Integer = DenoA
-            Dim z As Integer = NumeB
-            Dim y2 As Integer = DenoB
-            Dim z2 As Integer = NumeC
-            Dim y3 As Integer = DenoC
+            Dim NowNumeA As Integer = NumeA
+            Dim NowDenoA As Integer = DenoA
+            Dim NowNumeB As Integer = NumeB
+            Dim NowDenoB As Integer = DenoB
+            Dim NowNumeC As Integer = NumeC
+            Dim NowDenoC As Integer = DenoC
 
             ' Each step recomputes the GCD from the current values. A pair whose common factor an
             ' earlier step already removed divides by 1 and changes nothing.
-            Dim msgList() As String = msg.Split("@")
-            For Each Lst As String In msgList
+            Dim Pairs() As String = Ordering.Split("@")
+            For Each Pair As String In Pairs
 
-                Select Case Lst
+                Select Case Pair
                     Case "numeA#denoB"
-                        Dim cd As Integer = GCD(x, y2)
-                        x \= cd
-                        y2 \= cd
+                        Dim cd As Integer = GCD(NowNumeA, NowDenoB)
+                        NowNumeA \= cd
+                        NowDenoB \= cd
 
                     Case "numeA#denoC"
-                        Dim cd As Integer = GCD(x, y3)
-                        x \= cd
-                        y3 \= cd
+                        Dim cd As Integer = GCD(NowNumeA, NowDenoC)
+                        NowNumeA \= cd
+                        NowDenoC \= cd
 
                     Case "numeB#denoA"
-                        Dim cd As Integer = GCD(z, y)
-                        z \= cd
-                        y \= cd
+                        Dim cd As Integer = GCD(NowNumeB, NowDenoA)
+                        NowNumeB \= cd
+                        NowDenoA \= cd
 
                     Case "numeB#denoC"
-                        Dim cd As Integer = GCD(z, y3)
-                        z \= cd
-                        y3 \= cd
+                        Dim cd As Integer = GCD(NowNumeB, NowDenoC)
+                        NowNumeB \= cd
+                        NowDenoC \= cd
 
                     Case "numeC#denoA"
-                        Dim cd As Integer = GCD(z2, y)
-                        z2 \= cd
-                        y \= cd
+                        Dim cd As Integer = GCD(NowNumeC, NowDenoA)
+                        NowNumeC \= cd
+                        NowDenoA \= cd
 
                     Case "numeC#denoB"
-                        Dim cd As Integer = GCD(z2, y2)
-                        z2 \= cd
-                        y2 \= cd
+                        Dim cd As Integer = GCD(NowNumeC, NowDenoB)
+                        NowNumeC \= cd
+                        NowDenoB \= cd
                 End Select
             Next
 
 
             ' Numerators and denominators keep their positions A, B and C, so the string lines up
             ' with the [n×n×n]/[d×d×d] form the caller writes.
-            ms = "[" & CStr(x) & "×" & CStr(z) & "×" & CStr(z2) & "]" & "/" &
-              "[" & CStr(y) & "×" & CStr(y2) & "×" & CStr(y3) & "]"
+            ms = "[" & CStr(NowNumeA) & "×" & CStr(NowNumeB) & "×" & CStr(NowNumeC) & "]" & "/" &
+              "[" & CStr(NowDenoA) & "×" & CStr(NowDenoB) & "×" & CStr(NowDenoC) & "]"
             msList.Add(ms)
 
         Next
         '重複した結果を除いた結果文字列を作る
-        Dim nowList As New List(Of String)
         ' Different orderings often end in the same string. Distinct keeps first occurrences in
         ' order, so index 0 is the result of the first ordering.
-        nowList = msList.Distinct.ToList()
-
-        Return nowList
+        Return msList.Distinct.ToList()
 
     End Function
 
@@ -661,7 +657,7 @@ Public Class HowToCalc
         ' one argument 0 the result is the other one's absolute value, e.g. GCD(0, 10) = 10. With
         ' both 0 the loop does not run and 0 is returned. The cost grows linearly with the larger
         ' value.
-        Dim max As Integer = CInt(Math.Max(N1, N2))
+        Dim max As Integer = Math.Max(N1, N2)
         Dim result As Integer
 
         For i As Integer = 1 To max
@@ -669,7 +665,6 @@ Public Class HowToCalc
                 result = i
             End If
         Next
-        result = result
         Return result
     End Function
 
@@ -677,9 +672,7 @@ Public Class HowToCalc
     Function LCM(N1 As Integer, N2 As Integer) As Integer
 
         ' LCM(4, 6) = 24 \ 2 = 12, and Abs drops any sign.
-        Dim result As Integer = CInt(Math.Abs(N1 * N2 \ GCD(N1, N2)))
-        result = result
-        Return result
+        Return Math.Abs(N1 * N2 \ GCD(N1, N2))
     End Function
 
 End Class
