@@ -56,7 +56,7 @@ Public Class FormRecord
         Dim Totals As New List(Of Integer)
         For Each r In Results
             ' Each line is expected as title,correct,total. A line with fewer fields throws.
-            Dim rs() As String = r.Split(CChar(","))
+            Dim rs() As String = r.Split(","c)
             Titles.Add(rs(0))
             Corrects.Add(CInt(rs(1)))
             Totals.Add(CInt(rs(2)))
@@ -94,14 +94,14 @@ Take:
         Next
         Dim cpbs() = {CPBar1, CPBar2, CPBar3}
         '結果を表示する
-        For Each temp In Titles
+        For Each Title In Titles
             ' IndexOf finds the right row only because the merge left every title unique.
-            Dim index As Integer = Titles.IndexOf(temp)
+            Dim index As Integer = Titles.IndexOf(Title)
             Dim point As Integer = Points(index)
             ' Each title must be the text "1", "2" or "3", which selects the bar and label. Other
             ' text throws.
-            cpbs(CInt(temp) - 1).Value = point
-            LblResults(CInt(temp) - 1).Text = $"{point.ToString,4} 点({Corrects(index).ToString}/{Totals(index).ToString})"
+            cpbs(CInt(Title) - 1).Value = point
+            LblResults(CInt(Title) - 1).Text = $"{point.ToString,4} 点({Corrects(index).ToString}/{Totals(index).ToString})"
         Next
     End Sub
 
