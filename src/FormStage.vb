@@ -932,7 +932,6 @@ Public Class FormStage
             e.Graphics.TranslateTransform(0, OY)    'OY ( < 0)だけの移動量
         End If
 
-        Dim PData As List(Of String) = AdvicePaintData
         Dim OX As Single = 10 '左方向との隙間
         e.Graphics.Clear(SystemColors.Window) '移動後、白く塗りなおし
         Dim FontSize As Single = 12
@@ -940,16 +939,13 @@ Public Class FormStage
         Dim FontsizePerPixel As Single = FontSize / 10
         Dim Fnt As Font = New Font("メイリオ", FontSize)
 
-        For Each l As String In PData
+        For Each l As String In AdvicePaintData
             ' Each line holds units joined by "#". Each unit is "word@?@colour marker@x@y", and
             ' the second field is not used.
             Dim PrintDataUnits As String() = l.Split("#"c)
             For Each s2 As String In PrintDataUnits
                 Dim PrintData As String() = s2.Split("@"c)
                 Dim Word As String = PrintData(0)
-                Dim Colour As String = PrintData(1)
-
-                Dim Fc As Font = Fnt
 
                 Dim Brush As Brush = Brushes.Black
                 ' These markers are the same characters as the Blk to Yel constants. An unknown
@@ -973,7 +969,7 @@ Public Class FormStage
                 Dim BaseTop As Single = CSng(PrintData(4)) * FontsizePerPixel
 
                 e.Graphics.SmoothingMode = System.Drawing.Drawing2D.SmoothingMode.HighQuality
-                e.Graphics.DrawString(Word, Fc, Brush, BaseLeft, BaseTop)
+                e.Graphics.DrawString(Word, Fnt, Brush, BaseLeft, BaseTop)
             Next s2
         Next l
         Fnt.Dispose()
